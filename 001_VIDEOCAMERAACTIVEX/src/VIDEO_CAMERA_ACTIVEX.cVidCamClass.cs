@@ -83,5 +83,10 @@ namespace VIDEO_CAMERA_ACTIVEX
 		/// </summary>
 		[DispId(1610809380)]
 		public virtual extern bool Capture([In(), Out(), Optional(), DefaultParameterValue(15)] ref int lFps, [In(), Out(), Optional(), DefaultParameterValue(false)] ref bool bLimitSec, [In(), Out(), Optional(), DefaultParameterValue(30)] ref int lLimitSec, [In(), Out(), Optional(), DefaultParameterValue(true)] ref bool bCaptureAudio, [In(), Out(), Optional(), DefaultParameterValue(true)] ref bool bUserHitOKToCapture, [In(), Out(), Optional(), DefaultParameterValue(true)] ref bool bAbortLeftMouse, [In(), Out(), Optional(), DefaultParameterValue(true)] ref bool bAbortRightMouse, [In(), Out(), Optional(), DefaultParameterValue(true)] ref bool bAVStreamMaster, [In(), Out(), Optional(), DefaultParameterValue(-1)] ref int lIndexSize);
+		
+		[DispId(1073938456)]
+		public virtual extern bool AutoSizing { get; set; }
+		
+		public virtual extern event __cVidCam_ErrorEventHandler Error;
 	}
 }

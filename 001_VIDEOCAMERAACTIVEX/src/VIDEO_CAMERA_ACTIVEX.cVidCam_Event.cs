@@ -6,6 +6,5 @@ namespace VIDEO_CAMERA_ACTIVEX
 	/// the event interface.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void __cVidCam_ErrorEventHandler([In, Out] ref int lErrNumber, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string sErrMessage);
 }

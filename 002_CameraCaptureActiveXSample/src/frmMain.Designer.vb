@@ -20,7 +20,7 @@
 	Public WithEvents lblTitle As System.Windows.Forms.Label
 	Public WithEvents lblAddress As System.Windows.Forms.Label
 	Public WithEvents picLogo As System.Windows.Forms.Panel
-	Public WithEvents cCam1 As AxCamera_Capture_ActiveX.AxcCam
+	Public WithEvents cCam1 As AxVIDEO_CAMERA_ACTIVEX.AxcVidCam
 	Public WithEvents cmdConnect As System.Windows.Forms.Button
 	Public WithEvents cboDrivers As System.Windows.Forms.ComboBox
 	Public WithEvents cmdLoadPalette As System.Windows.Forms.Button
@@ -43,7 +43,7 @@
     Me.picLogo = New System.Windows.Forms.Panel
     Me.lblTitle = New System.Windows.Forms.Label
     Me.lblAddress = New System.Windows.Forms.Label
-    Me.cCam1 = New AxCamera_Capture_ActiveX.AxcCam
+    Me.cCam1 = New AxVIDEO_CAMERA_ACTIVEX.AxcVidCam
     Me.cmdConnect = New System.Windows.Forms.Button
     Me.cboDrivers = New System.Windows.Forms.ComboBox
     Me.cmdLoadPalette = New System.Windows.Forms.Button

@@ -1,4 +1,4 @@
-Imports AxCamera_Capture_ActiveX
+Imports AxVIDEO_CAMERA_ACTIVEX
 ''' <summary>
 ''' Main window. Each button makes one cCam1 call with no checks of its own, and this form keeps no
 ''' connection or capture state.
@@ -10,7 +10,7 @@ Friend Class frmMain
     ''' Every report from the component ends in a blocking message box, including the completion and
     ''' cancel notices listed below.
     ''' </summary>
-    Private Sub cCam1_Error(ByVal eventSender As System.Object, ByVal eventArgs As AxCamera_Capture_ActiveX.__cCam_ErrorEvent) Handles cCam1.Error
+    Private Sub cCam1_Error(ByVal eventSender As System.Object, ByVal eventArgs As AxVIDEO_CAMERA_ACTIVEX.__cVidCam_ErrorEvent) Handles cCam1.Error
         'Occurs when error has ocured during derver open/close and cam capture/record procedures.
         'sErrMessage - contains the error description
         'lErrNumber - contains the error number

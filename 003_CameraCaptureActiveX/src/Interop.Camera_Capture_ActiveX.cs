@@ -101,6 +101,23 @@ namespace Camera_Capture_ActiveX
     }
 
     /// <summary>
+    /// Lets `new cCam()` create the coclass and expose both the methods and the Error event.
+    /// </summary>
+    [ComImport, CoClass(typeof(cCamClass)), Guid("71F731CE-DA5D-45FA-AA19-6F2F0B29B43D")]
+    public interface cCam : _cCam, __cCam_Event
+    {
+    }
+
+    /// <summary>
+    /// Event side of cCam; the runtime hands a subscription to Error to the provider named here.
+    /// </summary>
+    [ComEventInterface(typeof(__cCam), typeof(__cCam_EventProvider)), TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+    public interface __cCam_Event
+    {
+        event __cCam_ErrorEventHandler Error;
+    }
+
+    /// <summary>
     /// ComSourceInterfaces names __cCam, with a double null ending the list. This is the event
     /// interface whose Error event the provider connects to.
     /// </summary>
@@ -146,6 +163,7 @@ namespace Camera_Capture_ActiveX
         /// </summary>
         [DispId(0x60030011), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern bool Capture([In, Out, Optional, DefaultParameterValue(15)] ref int lFps, [In, Out, Optional, DefaultParameterValue(false)] ref bool bLimitSec, [In, Out, Optional, DefaultParameterValue(30)] ref int lLimitSec, [In, Out, Optional, DefaultParameterValue(true)] ref bool bCaptureAudio, [In, Out, Optional, DefaultParameterValue(true)] ref bool bUserHitOKToCapture, [In, Out, Optional, DefaultParameterValue(true)] ref bool bAbortLeftMouse, [In, Out, Optional, DefaultParameterValue(true)] ref bool bAbortRightMouse, [In, Out, Optional, DefaultParameterValue(true)] ref bool bAVStreamMaster, [In, Out, Optional, DefaultParameterValue(-1)] ref int lIndexSize);
+        public virtual extern event __cCam_ErrorEventHandler Error;
     }
     # region   Event Provider class
 

@@ -129,6 +129,32 @@ namespace AxVIDEO_CAMERA_ACTIVEX
         }
         
         /// <summary>
+        ///(Method Capture of activeXControl)
+        ///</summary>
+        public virtual bool Capture(int lFps)
+        {
+            if ((this.ocx == null))
+            {
+                throw new AxHost.InvalidActiveXStateException("Capture", AxHost.ActiveXInvokeKind.MethodInvoke);
+            }
+            // The frame rate and eight Missing.Value entries, so the control applies its own
+            // defaults to the rest.
+            object[] paramsArray = new object[] {
+                    lFps,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value,
+                    System.Reflection.Missing.Value};
+            System.Type T = typeof(VIDEO_CAMERA_ACTIVEX._cVidCam);
+            System.Reflection.MethodInfo m = T.GetMethod("Capture");
+            return (bool)m.Invoke(this.ocx, paramsArray);
+        }
+        
+        /// <summary>
         ///(Method SetCompression of activeXControl)
         ///</summary>
         public virtual bool SetCompression()

@@ -1,4 +1,4 @@
-using AxCamera_Capture_ActiveX;
+using AxVIDEO_CAMERA_ACTIVEX;
 using System;
 using System.Linq;
 using System.ComponentModel;
@@ -20,7 +20,7 @@ namespace VIDEO_CAMERA_ACTIVEX_SAMPLE
 		internal System.Windows.Forms.Button cmdSource;
 		internal System.Windows.Forms.Button cmdConnect;
 		internal System.Windows.Forms.ComboBox cboDrivers;
-		private AxCamera_Capture_ActiveX.AxcCam axcCam1;
+		private AxVIDEO_CAMERA_ACTIVEX.AxcVidCam axcCam1;
 		private System.ComponentModel.Container components = null;
 
 		protected static frmMain _InstancePtr = null;
@@ -72,7 +72,7 @@ namespace VIDEO_CAMERA_ACTIVEX_SAMPLE
 			this.cmdSource = new System.Windows.Forms.Button();
 			this.cmdConnect = new System.Windows.Forms.Button();
 			this.cboDrivers = new System.Windows.Forms.ComboBox();
-			this.axcCam1 = new AxCamera_Capture_ActiveX.AxcCam();
+			this.axcCam1 = new AxVIDEO_CAMERA_ACTIVEX.AxcVidCam();
 			((System.ComponentModel.ISupportInitialize)(this.axcCam1)).BeginInit();
 			this.SuspendLayout();
 			//
@@ -191,7 +191,7 @@ namespace VIDEO_CAMERA_ACTIVEX_SAMPLE
 			this.axcCam1.OcxState = ((System.Windows.Forms.AxHost.State)(resources.GetObject("axcCam1.OcxState")));
 			this.axcCam1.Size = new System.Drawing.Size(368, 256);
 			this.axcCam1.TabIndex = 25;
-			this.axcCam1.Error += new AxCamera_Capture_ActiveX.__cCam_ErrorEventHandler(this.axcCam1_Error);
+			this.axcCam1.Error += new AxVIDEO_CAMERA_ACTIVEX.__cVidCam_ErrorEventHandler(this.axcCam1_Error);
 			//
 			// frmMain
 			//
@@ -366,7 +366,7 @@ namespace VIDEO_CAMERA_ACTIVEX_SAMPLE
 			axcCam1.SaveSingleFrame("C:\\CamCapture.bmp");
 		}
 
-		private void axcCam1_Error(object eventSender, AxCamera_Capture_ActiveX.__cCam_ErrorEvent eventArgs)
+		private void axcCam1_Error(object eventSender, AxVIDEO_CAMERA_ACTIVEX.__cVidCam_ErrorEvent eventArgs)
 		{
 			// The error number is shown in brackets after the message text.
 			MessageBox.Show("Error: " + eventArgs.sErrMessage + "(" + eventArgs.lErrNumber + ")");
