@@ -1,6 +1,6 @@
 namespace AxVIDEO_CAMERA_ACTIVEX
 {
-    using AxHost = System.Windows.Forms.AxHost;
+    using AxHost = AxHosting.AxHost;
     using System;
     using System.Runtime.InteropServices;
     using VIDEO_CAMERA_ACTIVEX;
