@@ -60,8 +60,8 @@ namespace CameraCapture.Tests
 		{
 			Ui.Run((form, camera, drives) =>
 			{
-				string saved = Path.Combine(drives, "saved.pal"), again = Path.Combine(drives, "again.pal");
-				using (Dialogs dialogs = new Dialogs(saved, saved, again))
+				string saved = Path.Combine(drives, "saved.pal"), again = Path.Combine(drives, "again.pal"), text = Path.Combine(drives, "text.pal");
+				using (Dialogs dialogs = new Dialogs(saved, saved, again, text))
 				{
 					form.cmdConnect.PerformClick();
 					form.cmdSavePalette.PerformClick();
@@ -73,6 +73,8 @@ namespace CameraCapture.Tests
 					form.cmdLoadPalette.PerformClick();
 					Assert.True(camera.PaletteSave());
 					Assert.Equal(palette, File.ReadAllBytes(again));
+					File.WriteAllText(text, "not a palette");
+					Assert.False(camera.PaletteLoad());
 					Assert.Empty(dialogs.Shown);
 				}
 			});
