@@ -65,8 +65,8 @@ namespace VIDEO_CAMERA_ACTIVEX
 			try
 			{
 				// Only the first sink whose handler equals the given one is removed; an unknown
-				// handler leaves everything unchanged.
-				int count = m_aEventSinkHelpers.Count;
+				// handler, or one removed while no sink list exists, leaves everything unchanged.
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				int index;
 				for (index = 0; index < count; index++)
 				{

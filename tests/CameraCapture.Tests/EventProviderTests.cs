@@ -51,6 +51,7 @@ namespace CameraCapture.Tests
 		{
 			Events events = Through(part);
 			Handler handler = new Handler();
+			events.Remove(handler);
 			events.Add(handler);
 			events.Connect(0);
 			events.Remove(handler);
