@@ -1,5 +1,6 @@
-// Example: a caller of the interop assemblies 001 and 003. It creates the control's stand-in in
-// place of COM activation and handles Error through each assembly's coclass interface.
+// Example: a caller of the interop assemblies VIDEO_CAMERA_ACTIVEX and Camera_Capture_ActiveX. It
+// creates the control's stand-in in place of COM activation and handles Error through each
+// assembly's coclass interface.
 using System;
 
 namespace ErrorEvents

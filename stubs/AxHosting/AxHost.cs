@@ -1,5 +1,5 @@
 // Stand-in for System.Windows.Forms.AxHost, Windows' ActiveX hosting: Mono's AxHost cannot host
-// anything on Linux and there is no COM. Only what the wrapper in 004 and the samples use. The
+// anything on Linux and there is no COM. Only what the wrapper AxcVidCam and the samples use. The
 // control for the CLSID is the managed class carrying that Guid, from the program's own folder.
 using System;
 using System.ComponentModel;

@@ -35,7 +35,7 @@ namespace CameraCapture.Tests
 		private static Events Through(string part)
 		{
 			VideoCamera camera = new VideoCamera();
-			if (part == "001")
+			if (part == "VIDEO_CAMERA_ACTIVEX")
 			{
 				VIDEO_CAMERA_ACTIVEX.cVidCam vidCam = camera;
 				return new Events { Add = h => vidCam.Error += h.Error, Remove = h => vidCam.Error -= h.Error, Connect = vidCam.ConnectDriver };
@@ -45,8 +45,8 @@ namespace CameraCapture.Tests
 		}
 
 		[Theory]
-		[InlineData("001")]
-		[InlineData("003")]
+		[InlineData("VIDEO_CAMERA_ACTIVEX")]
+		[InlineData("Camera_Capture_ActiveX")]
 		public void Error_reaches_a_handler_until_it_is_removed(string part)
 		{
 			Events events = Through(part);
@@ -60,8 +60,8 @@ namespace CameraCapture.Tests
 		}
 
 		[Theory]
-		[InlineData("001")]
-		[InlineData("003")]
+		[InlineData("VIDEO_CAMERA_ACTIVEX")]
+		[InlineData("Camera_Capture_ActiveX")]
 		public void Providers_keep_one_sink_a_handler(string part)
 		{
 			Events events = Through(part);

@@ -7,7 +7,7 @@ using AxHost = AxHosting.AxHost;
 namespace CameraCapture.Tests
 {
 	/// <summary>
-	/// The rules the jobs rest on, through the wrapper on 005's form; the errors reach the form's
+	/// The rules the jobs rest on, through the wrapper on the C# sample's form; the errors reach the form's
 	/// message box.
 	/// </summary>
 	public class RuleTests

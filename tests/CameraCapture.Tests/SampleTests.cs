@@ -6,7 +6,7 @@ using Xunit;
 namespace CameraCapture.Tests
 {
 	/// <summary>
-	/// 005's jobs, each through its form's own controls.
+	/// The C# sample's jobs, each through its form's own controls.
 	/// </summary>
 	public class SampleTests
 	{

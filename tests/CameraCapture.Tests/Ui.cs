@@ -15,7 +15,7 @@ using Xunit;
 namespace CameraCapture.Tests
 {
 	/// <summary>
-	/// Starts 005's form on a thread of its own, with the stand-in's settings: the given drivers
+	/// Starts the C# sample's form on a thread of its own, with the stand-in's settings: the given drivers
 	/// and a new drives folder holding C.
 	/// </summary>
 	internal static class Ui

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 002's jobs, each through its form's own controls.
+''' The Visual Basic sample's jobs, each through its form's own controls.
 ''' </summary>
 Public Class SampleTests
     Private Const NotConnected As String = "Error: Driver is not connected to the target/selected device(3)"

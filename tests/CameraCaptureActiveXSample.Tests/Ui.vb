@@ -1,8 +1,8 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts 002's form on a thread of its own, with the stand-in's settings: the given drivers and a
-''' new drives folder holding C.
+''' Starts the Visual Basic sample's form on a thread of its own, with the stand-in's settings: the
+''' given drivers and a new drives folder holding C.
 ''' </summary>
 Friend Module Ui
     Public Sub Run(ByVal body As Action(Of frmMain, String), Optional ByVal drivers As String = "Camera A;Camera B")
