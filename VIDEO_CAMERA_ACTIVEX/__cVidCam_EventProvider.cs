@@ -18,10 +18,8 @@ namespace VIDEO_CAMERA_ACTIVEX
 			// Looks up the component's connection point for the event interface and starts an
 			// empty sink list; runs on first subscription and again after the last one was
 			// removed.
-			UCOMIConnectionPoint tmp = null;
-			Guid g = new Guid(new byte[]{0x32, 0xC7, 0x03, 0xB3, 0x97, 0x69, 0xDB, 0x41, 0xB2, 0x50, 0x0A, 0xC2, 0xF1, 0xD5, 0x3B, 0x4B});
-			m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-			m_ConnectionPoint = (UCOMIConnectionPoint)tmp;
+			Guid g = typeof(__cVidCam).GUID;
+			m_ConnectionPointContainer.FindConnectionPoint(ref g, out m_ConnectionPoint);
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
@@ -104,7 +102,7 @@ namespace VIDEO_CAMERA_ACTIVEX
 		}
 
 		/// <summary>
-		/// Impelements dispose pattern.
+		/// Implements the dispose pattern.
 		/// </summary> 
 		public void Dispose()
 		{

@@ -15,10 +15,10 @@ namespace VIDEO_CAMERA_ACTIVEX
 		/// Forwards the component's Error event to the one handler this sink was created for; with
 		/// no handler attached the call is dropped.
 		/// </summary>
-		public void Error(ref int a, ref string b)
+		public void Error(ref int lErrNumber, ref string sErrMessage)
 		{
 			if (m_ErrorDelegate != null)
-				m_ErrorDelegate(ref a, ref b);
+				m_ErrorDelegate(ref lErrNumber, ref sErrMessage);
 		}
 
 		/// <summary>

@@ -6,10 +6,10 @@ namespace VIDEO_CAMERA_ACTIVEX
 	
 	/// <summary>
 	/// Dual method interface of the component; members and DispIds must stay in the same order and
-	/// values as the class above.
+	/// values as cVidCamClass.
 	/// </summary>
 	[ComImport()]
-	[TypeLibType(((short)(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)))]
+	[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
 	[Guid("E44D8A26-B42D-45AF-BC98-D1A83B90112A")]
 	public interface _cVidCam
 	{

@@ -11,7 +11,7 @@ namespace VIDEO_CAMERA_ACTIVEX
 	/// </summary>
 	[ComImport()]
 	[ClassInterface(ClassInterfaceType.None)]
-	[TypeLibType(((short)(TypeLibTypeFlags.FControl)))]
+	[TypeLibType(TypeLibTypeFlags.FControl)]
 	[Guid("82C33824-0907-4CC8-9385-BE1E25106C5A")]
 	[ComSourceInterfaces(typeof(VIDEO_CAMERA_ACTIVEX.__cVidCam))]
 	public class cVidCamClass : _cVidCam,
