@@ -1,14 +1,12 @@
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
-using System.Reflection.Emit;
-using System.Security;
 using System.Collections;
 using System.Threading;
 using ComTypes = System.Runtime.InteropServices.ComTypes;
 namespace Camera_Capture_ActiveX
 {
-    [TypeLibType(4240)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     [ComImport, Guid("9335747C-210E-4B95-9DB7-AA6D6E80E5F2"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     public interface __cCam
     {
@@ -36,7 +34,6 @@ namespace Camera_Capture_ActiveX
             {
                 m_ErrorDelegate(ref lErrNumber, ref sErrMessage);
             }
-            return;
         }
 
         internal __cCam_SinkHelper()
@@ -47,7 +44,7 @@ namespace Camera_Capture_ActiveX
     }
 
 
-    [ComImport, TypeLibType(4304), Guid("71F731CE-DA5D-45FA-AA19-6F2F0B29B43D")]
+    [ComImport, TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable), Guid("71F731CE-DA5D-45FA-AA19-6F2F0B29B43D")]
     public interface _cCam
     {
         /// <summary>
@@ -181,14 +178,12 @@ namespace Camera_Capture_ActiveX
         /// </summary>
         private void Init()
         {
-            ComTypes.IConnectionPoint connectionPoint = null;
-            // The interface id is built from raw bytes, so it has to be kept in step by hand.
-            // FindConnectionPoint takes it by ref, which is why it sits in a local variable.
-            Guid t_guid = new Guid(new byte[] { 124, 116, 53, 147, 14, 33, 149, 75, 157, 183, 170, 109, 110, 128, 229, 242 });
+            // FindConnectionPoint takes the interface id by ref, which is why it sits in a local
+            // variable.
+            Guid t_guid = typeof(__cCam).GUID;
             // If the component does not expose this connection point, FindConnectionPoint throws
             // here. In that case m_ConnectionPoint stays null, and the next add_Error tries again.
-            m_ConnectionPointContainer.FindConnectionPoint(ref t_guid, out connectionPoint);
-            m_ConnectionPoint = (ComTypes.IConnectionPoint)(object)connectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref t_guid, out m_ConnectionPoint);
             m_aEventSinkHelpers = new ArrayList();
         }
         public void add_Error(__cCam_ErrorEventHandler value)
@@ -257,7 +252,7 @@ namespace Camera_Capture_ActiveX
                             if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(m_ConnectionPoint);
-                                m_ConnectionPoint = (ComTypes.IConnectionPoint)null;
+                                m_ConnectionPoint = null;
                                 // Setting the list to null makes later remove calls return at once
                                 // until a handler is added again.
                                 m_aEventSinkHelpers = null;
